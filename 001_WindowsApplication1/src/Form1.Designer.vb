@@ -41,7 +41,7 @@ Partial Class Form1
         Me.ToolTipEx1.Content = "Contenu interne"
         Me.ToolTipEx1.ContentFont = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ToolTipEx1.ContentImage = Nothing
-        Me.ToolTipEx1.ContentPriority = SydeVex.ToolTipEx.SydeVex.WinControls.ToolTipEx.eContentPriority.ContentForeColor
+        Me.ToolTipEx1.ContentPriority = SydeVex.ToolTipEx.SydeVex.WinControls.ToolTipEx.eContentPriority.AssociatedControlToolTipContent
         Me.ToolTipEx1.GradientColor = System.Drawing.Color.Cornsilk
         Me.ToolTipEx1.Margin = 15
         Me.ToolTipEx1.OwnerDraw = True
