@@ -241,7 +241,7 @@ Public Class ToolTipEx
         Size = Nothing
     End Sub
     Public Sub New(ByVal myAssociatedControl As Control, ByVal mySize As Size)
-        Content = GetToolTip(AssociatedControl)
+        Content = GetToolTip(myAssociatedControl)
         TitleImage = Nothing
         ContentImage = Nothing
         TitleFont = Nothing
@@ -318,7 +318,7 @@ Public Class ToolTipEx
     ''' Draw and Popup read these properties. Custom drawing applies only if window is the same
     ''' object as AssociatedControl.
     ''' </summary>
-    Public Sub Show(ByVal myTitle As String, ByVal myText As String, ByVal myTitlePicture As Image, ByVal myContentPicture As Image, ByVal myTitleFont As Font, ByVal myContentFont As Font, ByVal window As IWin32Window)
+    Public Overloads Sub Show(ByVal myTitle As String, ByVal myText As String, ByVal myTitlePicture As Image, ByVal myContentPicture As Image, ByVal myTitleFont As Font, ByVal myContentFont As Font, ByVal window As IWin32Window)
         Content = myText
         ToolTipTitle = myTitle
         TitleImage = myTitlePicture
@@ -328,7 +328,7 @@ Public Class ToolTipEx
         MyBase.Show(myText, window)
     End Sub
 
-    Public Sub Show(ByVal myTitle As String, ByVal myText As String, ByVal myTitlePicture As Image, ByVal myContentPicture As Image, ByVal myTitleFont As Font, ByVal myContentFont As Font, ByVal window As IWin32Window, ByVal duration As Integer)
+    Public Overloads Sub Show(ByVal myTitle As String, ByVal myText As String, ByVal myTitlePicture As Image, ByVal myContentPicture As Image, ByVal myTitleFont As Font, ByVal myContentFont As Font, ByVal window As IWin32Window, ByVal duration As Integer)
         Content = myText
         ToolTipTitle = myTitle
         TitleImage = myTitlePicture
@@ -338,7 +338,7 @@ Public Class ToolTipEx
         MyBase.Show(myText, window, duration)
     End Sub
 
-    Public Sub Show(ByVal myTitle As String, ByVal myText As String, ByVal myTitlePicture As Image, ByVal myContentPicture As Image, ByVal myTitleFont As Font, ByVal myContentFont As Font, ByVal window As IWin32Window, ByVal x As Integer, ByVal y As Integer)
+    Public Overloads Sub Show(ByVal myTitle As String, ByVal myText As String, ByVal myTitlePicture As Image, ByVal myContentPicture As Image, ByVal myTitleFont As Font, ByVal myContentFont As Font, ByVal window As IWin32Window, ByVal x As Integer, ByVal y As Integer)
         Content = myText
         ToolTipTitle = myTitle
         TitleImage = myTitlePicture
@@ -348,7 +348,7 @@ Public Class ToolTipEx
         MyBase.Show(myText, window, x, y)
     End Sub
 
-    Public Sub Show(ByVal myTitle As String, ByVal myText As String, ByVal myTitlePicture As Image, ByVal myContentPicture As Image, ByVal myTitleFont As Font, ByVal myContentFont As Font, ByVal window As IWin32Window, ByVal point As Point)
+    Public Overloads Sub Show(ByVal myTitle As String, ByVal myText As String, ByVal myTitlePicture As Image, ByVal myContentPicture As Image, ByVal myTitleFont As Font, ByVal myContentFont As Font, ByVal window As IWin32Window, ByVal point As Point)
         Content = myText
         ToolTipTitle = myTitle
         TitleImage = myTitlePicture
@@ -358,7 +358,7 @@ Public Class ToolTipEx
         MyBase.Show(myText, window, point)
     End Sub
 
-    Public Sub Show(ByVal myTitle As String, ByVal myText As String, ByVal myTitlePicture As Image, ByVal myContentPicture As Image, ByVal myTitleFont As Font, ByVal myContentFont As Font, ByVal window As IWin32Window, ByVal point As Point, ByVal duration As Integer)
+    Public Overloads Sub Show(ByVal myTitle As String, ByVal myText As String, ByVal myTitlePicture As Image, ByVal myContentPicture As Image, ByVal myTitleFont As Font, ByVal myContentFont As Font, ByVal window As IWin32Window, ByVal point As Point, ByVal duration As Integer)
         Content = myText
         ToolTipTitle = myTitle
         TitleImage = myTitlePicture
@@ -368,7 +368,7 @@ Public Class ToolTipEx
         MyBase.Show(myText, window, point, duration)
     End Sub
 
-    Public Sub Show(ByVal myTitle As String, ByVal myText As String, ByVal myTitlePicture As Image, ByVal myContentPicture As Image, ByVal myTitleFont As Font, ByVal myContentFont As Font, ByVal window As IWin32Window, ByVal x As Integer, ByVal y As Integer, ByVal duration As Integer)
+    Public Overloads Sub Show(ByVal myTitle As String, ByVal myText As String, ByVal myTitlePicture As Image, ByVal myContentPicture As Image, ByVal myTitleFont As Font, ByVal myContentFont As Font, ByVal window As IWin32Window, ByVal x As Integer, ByVal y As Integer, ByVal duration As Integer)
         Content = myText
         ToolTipTitle = myTitle
         TitleImage = myTitlePicture
