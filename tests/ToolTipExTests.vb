@@ -6,9 +6,9 @@ Imports Xunit
 ''' <summary>The rules of ToolTipEx that the jobs rest on: its drawing, its sizing and its associated control.</summary>
 Public Class ToolTipExTests
 
-    Private ReadOnly Button As New Button()
+    Private ReadOnly Target As New Button()
 
-    ''' <summary>A tip for Button with its fonts, colours, caption and title set.</summary>
+    ''' <summary>A tip for Target with its fonts, colours, caption and title set.</summary>
     Private Function NewTip(ByVal caption As String) As ToolTipEx
         Dim tip As New ToolTipEx()
         tip.TitleFont = New Font("Arial", 14, FontStyle.Bold)
@@ -17,7 +17,7 @@ Public Class ToolTipExTests
         tip.BackColor = Color.Blue
         tip.ForeColor = Color.Black
         tip.ToolTipTitle = "T"
-        tip.SetToolTip(Button, caption)
+        tip.SetToolTip(Target, caption)
         Return tip
     End Function
 
@@ -28,7 +28,7 @@ Public Class ToolTipExTests
     <Fact>
     Public Sub DrawFillsAGradientFromGradientColorToBackColor()
         Dim tip = NewTip("x")
-        Using picture = RaiseDraw(tip, Button, New Size(200, 100))
+        Using picture = RaiseDraw(tip, Target, New Size(200, 100))
             Assert.True(IsNear(Color.Yellow, picture.GetPixel(2, 2)), picture.GetPixel(2, 2).ToString())
             Assert.True(IsNear(Color.Blue, picture.GetPixel(197, 97)), picture.GetPixel(197, 97).ToString())
         End Using
@@ -46,7 +46,7 @@ Public Class ToolTipExTests
 
         ' The band: a black line at TitleHeight, the image at the top-left with its white made transparent,
         ' and the content below the band.
-        Using picture = RaiseDraw(tip, Button, New Size(200, 100))
+        Using picture = RaiseDraw(tip, Target, New Size(200, 100))
             Assert.Equal(Color.Black.ToArgb(), picture.GetPixel(100, tip.TitleHeight).ToArgb())
             Assert.True(IsNear(Color.Red, picture.GetPixel(10, 20)), picture.GetPixel(10, 20).ToString())
             Dim behindWhite = picture.GetPixel(60, 20)
@@ -57,7 +57,7 @@ Public Class ToolTipExTests
         ' No title: no line, and the content starts Margin from the top.
         tip.TitleImage = Nothing
         tip.ToolTipTitle = String.Empty
-        Using picture = RaiseDraw(tip, Button, New Size(200, 100))
+        Using picture = RaiseDraw(tip, Target, New Size(200, 100))
             Assert.False(IsDark(picture.GetPixel(100, tip.TitleHeight)))
             Assert.Equal(-1, RightmostInk(picture, tip.TitleHeight + 2))
         End Using
@@ -72,18 +72,18 @@ Public Class ToolTipExTests
 
         tip.Content = wide
         tip.ContentPriority = ToolTipEx.eContentPriority.UserDefinedToolTipContent
-        Using picture = RaiseDraw(tip, Button, New Size(200, 60))
+        Using picture = RaiseDraw(tip, Target, New Size(200, 60))
             Assert.True(RightmostInk(picture, 2) > captionEnd + 40)
         End Using
 
         tip.Content = String.Empty
-        Using picture = RaiseDraw(tip, Button, New Size(200, 60))
+        Using picture = RaiseDraw(tip, Target, New Size(200, 60))
             Assert.InRange(RightmostInk(picture, 2), tip.Margin, captionEnd)
         End Using
 
         tip.Content = wide
         tip.ContentPriority = ToolTipEx.eContentPriority.AssociatedControlToolTipContent
-        Using picture = RaiseDraw(tip, Button, New Size(200, 60))
+        Using picture = RaiseDraw(tip, Target, New Size(200, 60))
             Assert.InRange(RightmostInk(picture, 2), tip.Margin, captionEnd)
         End Using
     End Sub
@@ -92,33 +92,32 @@ Public Class ToolTipExTests
     Public Sub PopupAutoSizeFitsTheWiderOfContentAndTitleWithImage()
         Dim tip = NewTip("a rather long caption for the content")
         tip.TitleImage = New Bitmap(64, 32)
-        Dim content = TextRenderer.MeasureText(tip.GetToolTip(Button), tip.ContentFont)
+        Dim content = TextRenderer.MeasureText(tip.GetToolTip(Target), tip.ContentFont)
         Dim expectedHeight = content.Height + 2 * tip.Margin + tip.TitleHeight
 
-        Assert.Equal(New Size(content.Width + 2 * tip.Margin, expectedHeight), RaisePopup(tip, Button, New Size(7, 7)))
+        Assert.Equal(New Size(content.Width + 2 * tip.Margin, expectedHeight), RaisePopup(tip, Target, New Size(7, 7)))
 
         ' A longer title: the title plus the image scaled to the band (64x32 at 40 gives 80) sets the width.
         tip.ToolTipTitle = "A title much wider than its caption"
         Dim title = TextRenderer.MeasureText(tip.ToolTipTitle, tip.TitleFont)
-        Assert.Equal(New Size(title.Width + 80 + 2 * tip.Margin, expectedHeight), RaisePopup(tip, Button, New Size(7, 7)))
+        Assert.Equal(New Size(title.Width + 80 + 2 * tip.Margin, expectedHeight), RaisePopup(tip, Target, New Size(7, 7)))
     End Sub
 
     <Fact>
     Public Sub PopupWithoutAutoSizeOrSizeComputesTheSize()
         Dim tip = NewTip("caption")
-        Dim computed = RaisePopup(tip, Button, New Size(7, 7))
+        Dim computed = RaisePopup(tip, Target, New Size(7, 7))
         tip.AutoSize = False
-        Assert.Equal(computed, RaisePopup(tip, Button, New Size(7, 7)))
+        Assert.Equal(computed, RaisePopup(tip, Target, New Size(7, 7)))
     End Sub
 
     <Fact>
     Public Sub PopupWithoutAutoSizeTakesTheSizeGivenToTheConstructor()
-        Dim button As New Button()
-        Dim tip As New ToolTipEx(button, New Size(50, 60))
+        Dim tip As New ToolTipEx(Target, New Size(50, 60))
         tip.AutoSize = False
         tip.TitleFont = New Font("Arial", 14)
         tip.ContentFont = New Font("Arial", 8.25)
-        Assert.Equal(New Size(50, 60), RaisePopup(tip, button, New Size(7, 7)))
+        Assert.Equal(New Size(50, 60), RaisePopup(tip, Target, New Size(7, 7)))
     End Sub
 
     <Fact>
@@ -133,16 +132,16 @@ Public Class ToolTipExTests
         Assert.NotEqual(New Size(7, 7), RaisePopup(tip, other, New Size(7, 7)))
 
         ' The first control now has the standard look: a plain BackColor, and the size Windows Forms gave.
-        Using picture = RaiseDraw(tip, Button, New Size(200, 100))
+        Using picture = RaiseDraw(tip, Target, New Size(200, 100))
             Assert.Equal(Color.Blue.ToArgb(), picture.GetPixel(2, 2).ToArgb())
             Assert.Equal(Color.Blue.ToArgb(), picture.GetPixel(197, 97).ToArgb())
         End Using
-        Assert.Equal(New Size(7, 7), RaisePopup(tip, Button, New Size(7, 7)))
+        Assert.Equal(New Size(7, 7), RaisePopup(tip, Target, New Size(7, 7)))
     End Sub
     <Fact>
     Public Sub ShowStoresTitleImagesAndFontsBeforeThePopup()
         Using form As New Form()
-            form.Controls.Add(Button)
+            form.Controls.Add(Target)
             form.Show()
             Dim tip = NewTip("caption")
             Dim titleImage As New Bitmap(4, 4), contentImage As New Bitmap(4, 4)
@@ -150,18 +149,18 @@ Public Class ToolTipExTests
             Dim seen As Object() = Nothing
             AddHandler tip.Popup, Sub(sender, e) If seen Is Nothing Then seen = New Object() {tip.ToolTipTitle, tip.TitleImage, tip.ContentImage, tip.TitleFont, tip.ContentFont}
             Dim shows As Action() = {
-                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Button),
-                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Button, 5000),
-                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Button, 1, 2),
-                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Button, New Point(1, 2)),
-                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Button, New Point(1, 2), 5000),
-                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Button, 1, 2, 5000)}
+                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target),
+                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target, 5000),
+                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target, 1, 2),
+                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target, New Point(1, 2)),
+                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target, New Point(1, 2), 5000),
+                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target, 1, 2, 5000)}
 
             For Each show In shows
                 seen = Nothing
                 show()
                 PumpMessages(0.2)
-                tip.Hide(Button)
+                tip.Hide(Target)
                 Assert.Equal(New Object() {"title", titleImage, contentImage, titleFont, contentFont}, seen)
                 tip.ToolTipTitle = "T"
                 tip.TitleImage = Nothing
