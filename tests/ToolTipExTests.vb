@@ -138,35 +138,30 @@ Public Class ToolTipExTests
         End Using
         Assert.Equal(New Size(7, 7), RaisePopup(tip, Target, New Size(7, 7)))
     End Sub
+
     <Fact>
     Public Sub ShowStoresTitleImagesAndFontsBeforeThePopup()
         Using form As New Form()
             form.Controls.Add(Target)
             form.Show()
-            Dim tip = NewTip("caption")
             Dim titleImage As New Bitmap(4, 4), contentImage As New Bitmap(4, 4)
             Dim titleFont As New Font("Arial", 12), contentFont As New Font("Arial", 9)
-            Dim seen As Object() = Nothing
-            AddHandler tip.Popup, Sub(sender, e) If seen Is Nothing Then seen = New Object() {tip.ToolTipTitle, tip.TitleImage, tip.ContentImage, tip.TitleFont, tip.ContentFont}
-            Dim shows As Action() = {
-                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target),
-                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target, 5000),
-                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target, 1, 2),
-                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target, New Point(1, 2)),
-                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target, New Point(1, 2), 5000),
-                Sub() tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target, 1, 2, 5000)}
+            Dim shows As Action(Of ToolTipEx)() = {
+                Sub(tip) tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target),
+                Sub(tip) tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target, 5000),
+                Sub(tip) tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target, 1, 2),
+                Sub(tip) tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target, New Point(1, 2)),
+                Sub(tip) tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target, New Point(1, 2), 5000),
+                Sub(tip) tip.Show("title", "text", titleImage, contentImage, titleFont, contentFont, Target, 1, 2, 5000)}
 
             For Each show In shows
-                seen = Nothing
-                show()
-                PumpMessages(0.2)
-                tip.Hide(Target)
-                Assert.Equal(New Object() {"title", titleImage, contentImage, titleFont, contentFont}, seen)
-                tip.ToolTipTitle = "T"
-                tip.TitleImage = Nothing
-                tip.ContentImage = Nothing
-                tip.TitleFont = New Font("Arial", 14, FontStyle.Bold)
-                tip.ContentFont = New Font("Arial", 8.25)
+                Using tip = NewTip("caption")
+                    Dim seen As Object() = Nothing
+                    AddHandler tip.Popup, Sub(sender, e) If seen Is Nothing Then seen = New Object() {tip.ToolTipTitle, tip.TitleImage, tip.ContentImage, tip.TitleFont, tip.ContentFont}
+                    show(tip)
+                    tip.Hide(Target)
+                    Assert.Equal(New Object() {"title", titleImage, contentImage, titleFont, contentFont}, seen)
+                End Using
             Next
         End Using
     End Sub
