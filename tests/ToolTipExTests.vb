@@ -61,6 +61,15 @@ Public Class ToolTipExTests
             Assert.False(IsDark(picture.GetPixel(100, tip.TitleHeight)))
             Assert.Equal(-1, RightmostInk(picture, tip.TitleHeight + 2))
         End Using
+
+        ' A tip made without fonts sizes and draws its title and caption with the default fonts.
+        Dim plain As New ToolTipEx(Target)
+        plain.ToolTipTitle = "T"
+        plain.SetToolTip(Target, "x")
+        Assert.NotEqual(New Size(7, 7), RaisePopup(plain, Target, New Size(7, 7)))
+        Using picture = RaiseDraw(plain, Target, New Size(200, 100))
+            Assert.NotEqual(-1, RightmostInk(picture, plain.TitleHeight + 2))
+        End Using
     End Sub
 
     <Fact>

@@ -56,7 +56,7 @@ Public Class ToolTipEx
             Return _TitleFont
         End Get
         Set(ByVal Value As Font)
-            _TitleFont = Value
+            If Value IsNot Nothing Then _TitleFont = Value
         End Set
     End Property
     Private _TitleFont As New Font("Arial", 8.25, FontStyle.Bold, GraphicsUnit.Point, 0)
@@ -66,7 +66,7 @@ Public Class ToolTipEx
             Return _ContentFont
         End Get
         Set(ByVal Value As Font)
-            _ContentFont = Value
+            If Value IsNot Nothing Then _ContentFont = Value
         End Set
     End Property
     Private _ContentFont As New Font("Arial", 8.25, FontStyle.Regular, GraphicsUnit.Point, 0)
@@ -164,8 +164,8 @@ Public Class ToolTipEx
     Public Sub New()
         TitleImage = Nothing
         ContentImage = Nothing
-        ' These assignments replace the Arial defaults given at the field declarations, so both
-        ' fonts are Nothing until set.
+        ' The font setters ignore Nothing, so both fonts keep the Arial defaults given at the field
+        ' declarations until set.
         TitleFont = Nothing
         ContentFont = Nothing
         AssociatedControl = Nothing
