@@ -431,7 +431,9 @@ Public Class ToolTipEx
                 ' Vertical centre within the band. For example, TitleHeight 40 and text height 14
                 ' give 13.
                 centreY = (TitleHeight - e.Graphics.MeasureString(tempString, TitleFont).Height) \ 2
-                e.Graphics.DrawString(tempString, TitleFont, New SolidBrush(ForeColor), centreX, centreY)
+                Using myTextBrush As New SolidBrush(ForeColor)
+                    e.Graphics.DrawString(tempString, TitleFont, myTextBrush, centreX, centreY)
+                End Using
 
                 '-- on créé le contenu --#4
                 If Content = String.Empty Or Content = Nothing Or ContentPriority = eContentPriority.AssociatedControlToolTipContent Then
@@ -444,7 +446,9 @@ Public Class ToolTipEx
                     tempString = Content
                 End If
                 ' Content starts Margin from the left and Margin below the separator line.
-                e.Graphics.DrawString(tempString, ContentFont, New SolidBrush(ForeColor), Margin, Margin + TitleHeight)
+                Using myTextBrush As New SolidBrush(ForeColor)
+                    e.Graphics.DrawString(tempString, ContentFont, myTextBrush, Margin, Margin + TitleHeight)
+                End Using
 
             Else
                 '-- on créé le contenu --#4
@@ -453,7 +457,9 @@ Public Class ToolTipEx
                 Else
                     tempString = Content
                 End If
-                e.Graphics.DrawString(tempString, ContentFont, New SolidBrush(ForeColor), Margin, Margin)
+                Using myTextBrush As New SolidBrush(ForeColor)
+                    e.Graphics.DrawString(tempString, ContentFont, myTextBrush, Margin, Margin)
+                End Using
             End If
 
             '-- on affiche la photo dans le coin supérieur gauche --#5
@@ -474,6 +480,7 @@ Public Class ToolTipEx
                 ' White pixels become transparent so the gradient shows behind the image.
                 myPhoto.MakeTransparent(Color.White)
                 e.Graphics.DrawImage(myPhoto, coordX, coordY, newWidth, newHeigh)
+                myPhoto.Dispose()
             End If
 
         Else
