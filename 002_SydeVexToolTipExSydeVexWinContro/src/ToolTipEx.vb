@@ -530,8 +530,9 @@ Public Class ToolTipEx
             myTitleHeight = TextRenderer.MeasureText(ToolTipTitle, TitleFont).Height
 
             '-- calcul du contenu --#2
-            If ContentPriority = eContentPriority.AssociatedControlToolTipContent Then
-                ' In this mode the control's own caption is measured, not Content.
+            If Content = String.Empty Or Content = Nothing Or ContentPriority = eContentPriority.AssociatedControlToolTipContent Then
+                ' As in Draw, the control's own caption is measured unless Content is set and
+                ' ContentPriority is UserDefinedToolTipContent.
                 myWidth = TextRenderer.MeasureText(GetToolTip(e.AssociatedControl), ContentFont).Width
                 myHeight = TextRenderer.MeasureText(GetToolTip(e.AssociatedControl), ContentFont).Height
             Else
