@@ -62,7 +62,7 @@ Public Class ToolTipExTests
             Assert.Equal(-1, RightmostInk(picture, tip.TitleHeight + 2))
         End Using
 
-        ' A tip made without fonts sizes and draws its title and caption with the default fonts.
+        ' A tip made without fonts is sized and draws its caption with the default fonts.
         Dim plain As New ToolTipEx(Target)
         plain.ToolTipTitle = "T"
         plain.SetToolTip(Target, "x")
@@ -124,8 +124,6 @@ Public Class ToolTipExTests
     Public Sub PopupWithoutAutoSizeTakesTheSizeGivenToTheConstructor()
         Dim tip As New ToolTipEx(Target, New Size(50, 60))
         tip.AutoSize = False
-        tip.TitleFont = New Font("Arial", 14)
-        tip.ContentFont = New Font("Arial", 8.25)
         Assert.Equal(New Size(50, 60), RaisePopup(tip, Target, New Size(7, 7)))
     End Sub
 
