@@ -467,19 +467,19 @@ Public Class ToolTipEx
                 ' Draws from a new Bitmap copy, so MakeTransparent below changes the copy and not
                 ' TitleImage.
                 Dim myPhoto As New Bitmap(TitleImage)
-                Dim coordX As Integer, coordY As Integer, newWidth As Integer, newHeigh As Integer
+                Dim coordX As Integer, coordY As Integer, newWidth As Integer, newHeight As Integer
 
                 ' Keeps the aspect ratio within the band, less 3 pixels so the image at (2,2)
                 ' stays inside the separator line. For example, a 64x32 image with TitleHeight 40
                 ' is drawn 77x37. It is drawn last, over the gradient and text.
                 newWidth = (myPhoto.Width / myPhoto.Height) * TitleHeight - 3
-                newHeigh = TitleHeight - 3
+                newHeight = TitleHeight - 3
                 coordX = 2
                 coordY = 2
 
                 ' White pixels become transparent so the gradient shows behind the image.
                 myPhoto.MakeTransparent(Color.White)
-                e.Graphics.DrawImage(myPhoto, coordX, coordY, newWidth, newHeigh)
+                e.Graphics.DrawImage(myPhoto, coordX, coordY, newWidth, newHeight)
                 myPhoto.Dispose()
             End If
 
@@ -512,11 +512,10 @@ Public Class ToolTipEx
     ''' </summary>
     Private Sub ToolTipEx_Popup(ByVal sender As Object, ByVal e As System.Windows.Forms.PopupEventArgs) Handles Me.Popup
         Dim myWidth As Integer, myHeight As Integer, myFinalWidth As Integer, myFinalHeight As Integer
-        Dim imageWidth As Integer = 0, imageHeight As Integer = 0
+        Dim imageWidth As Integer = 0
 
         'on créé la possible photo dans le coin
         If TitleImage IsNot Nothing Then
-            imageHeight = TitleHeight
             ' Same scaling as in Draw, so the measured width matches the drawn title offset.
             imageWidth = TitleImage.Width / TitleImage.Height * TitleHeight
         End If
